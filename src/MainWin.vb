@@ -942,6 +942,9 @@ Public Class MainWin
     Private Sub SetSystemMenu()
         Dim lngRet As Integer = 0
         Dim intWork As Integer = 0
+
+        ' Without a system menu (no user32 under Mono) the dialog still loads, as in WndProc.
+        On Error Resume Next
         mintOriginalHandle = Me.Handle
 
         ’//拡張部分追加 - メニュー処理

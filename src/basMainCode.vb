@@ -148,7 +148,36 @@ Module basMainCode
         ' This is checked against REGKEY_SW, which names the same registry key as REGKEY_CONF but
         ' with the hive included in the string.
         pbolSwFlg = basSWCode.IsSwRegister(REGKEY_SW)
+
+        ' The editor's macro passes its window handle as the first argument and inserts what this
+        ' program writes to standard output at the cursor.
+        If My.Application.CommandLineArgs.Count > 0 Then pintHMHwnd = Val(My.Application.CommandLineArgs(0))
+
+        pfrmMainWin = New MainWin
+        pfrmMainWin.ShowDialog()
+        If pbolSeachFlg Then
+            pfrmInfoWin = New InfoWin
+            pfrmInfoWin.ShowDialog()
+        End If
+        If pintHitCount >= 0 Then
+            pstrResult = MakeResultText()
+            Console.Write(pstrResult)
+        End If
     End Sub
+
+    ''' <summary>
+    ''' Lays out items 0 to pintHitCount of parrItem by pstrCardFormat, one card after another.
+    ''' </summary>
+    Public Function MakeResultText() As String
+        Dim strResult As New System.Text.StringBuilder
+        For intN As Integer = 0 To pintHitCount
+            With parrItem(intN)
+                strResult.Append(pstrCardFormat.Replace("$(title)", .Title).Replace("$(price)", .LowPrice).Replace("$(uprice)", .Price) _
+                    .Replace("$(itemurl)", .URL).Replace("$(imageurl)", .ImageURL).Replace("\t", vbTab))
+            End With
+        Next
+        Return strResult.ToString
+    End Function
 
     '大分類【必須】のフルパスを返す
     Public Function SearchTopCategoryForValue(ByVal Index As Integer) As String
