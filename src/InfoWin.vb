@@ -471,6 +471,7 @@ Err1:
         Dim strPrice As String
         Dim intPrice As Integer
         Dim intLowPrice As Integer
+        Dim intUPrice As Integer
         Dim strTitle As String = ""
         Dim strURL As String
         Dim strOfferURL As String
@@ -532,6 +533,7 @@ Err1:
 
             intPrice = 0
             intLowPrice = 0
+            intUPrice = 0
             intTempPrice = 0
 
             intCurrent = 0
@@ -672,8 +674,9 @@ Err1:
                         ' The price order is: the lowest new price, then the used price only if
                         ' still 0, then the collectible price only when neither exists. An offer
                         ' or sale price further down overrides all of them.
+                        intUPrice = Val(strPrice.Replace("￥", "").Replace(" ", "").Replace(",", ""))
                         If intPrice = 0 Then
-                            intPrice = Val(strPrice.Replace("￥", "").Replace(" ", "").Replace(",", ""))
+                            intPrice = intUPrice
                         End If
                     Else
                         strPrice = ""
@@ -846,7 +849,7 @@ Err1:
                         .LowPrice = strLowPrice
                         .Title = strTitle
                         .IntPrice = intPrice
-                        .IntUPrice = intLowPrice
+                        .IntUPrice = intUPrice
                         ' The new-price text is stored only when intPrice exceeds intTempPrice.
                         ' IntNewLowPrice takes intTempPrice, not the number parsed from
                         ' strNewLowPrice.
