@@ -1,0 +1,158 @@
+Imports Microsoft.Win32
+
+''' <summary>
+''' Start, setup, history and options, About and help: the dialogs as Main opens them.
+''' </summary>
+Public Class StartTests
+
+    <Fact>
+    Public Sub Main_OpensTheSearchDialogAndWritesNothingOnCancel()
+        ResetSettings()
+        StoreKeys("AK", "SK")
+        Dim shownTitle As String = ""
+        Answer(OnForm(Of MainWin)(Sub(f)
+                                      shownTitle = f.Text
+                                      f.CancelKey.PerformClick()
+                                  End Sub))
+
+        Assert.Equal("", RunMain())
+        Assert.Equal("FennoMex", shownTitle)
+        Assert.Equal("AK", pstrAccessKey)
+        Assert.False(pbolSwFlg)
+        Assert.Equal(-1, pintHitCount)
+    End Sub
+
+    <Fact>
+    Public Sub FirstRun_SetupOpensByItselfAndStoresTheKeysEncoded()
+        ResetSettings()
+        Answer(OnForm(Of SetupWin)(Sub(f)
+                                       f.AccessKey.Text = "my-access"
+                                       f.SecretKey.Text = "my-secret"
+                                       f.CardFormat.Text = "$(title)"
+                                       f.OkKey.PerformClick()
+                                   End Sub),
+               OnForm(Of MainWin)(Sub(f) f.CancelKey.PerformClick()))
+
+        RunMain()
+
+        Dim stored As String = Registry.GetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "SecretKey", "")
+        Assert.NotEqual("my-secret", stored)
+        Assert.Equal("my-secret", pclsSystem.ConvPassword2(stored, clsSystem.CPCM.DECODE))
+        Assert.Equal("my-access", pstrAccessKey)
+        Assert.Equal("$(title)", pstrCardFormat)
+    End Sub
+
+    <Fact>
+    Public Sub FirstRun_EmptyKeyIsRefusedAndNoKeysCloseTheSearchDialog()
+        ResetSettings()
+        Dim messages As New List(Of String)
+        Dim stillOpen As Boolean = False
+        Answer(OnForm(Of SetupWin)(Sub(f) f.OkKey.PerformClick()),
+               OnMessage(Sub(text) messages.Add(text)),
+               OnForm(Of SetupWin)(Sub(f)
+                                       stillOpen = f.Visible
+                                       f.CancelKey.PerformClick()
+                                   End Sub),
+               OnMessage(Sub(text) messages.Add(text)))
+
+        Assert.Equal("", RunMain())
+
+        Assert.True(stillOpen)
+        Assert.Equal({"アクセスキーが入力されていません。", "アクセスキー又は、シークレットキーが設定されていません。" & vbNewLine}, messages)
+        Assert.False(pbolSeachFlg)
+    End Sub
+
+    <Fact>
+    Public Sub SetupButton_ReadsBackTheStoredKeysAndDropsTheDefaultFormat()
+        ResetSettings()
+        StoreKeys("AK", "SK")
+        Registry.SetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "CardFormat", "$(title)")
+        Dim shownKeys As String = ""
+        Answer(OnForm(Of MainWin)(Sub(f) f.SetupKey.PerformClick()),
+               OnForm(Of SetupWin)(Sub(f)
+                                       shownKeys = f.AccessKey.Text & "/" & f.SecretKey.Text & "/" & f.CardFormat.Text
+                                       f.CardFormat.Text = pstrDefCardFormat
+                                       f.OkKey.PerformClick()
+                                   End Sub),
+               OnForm(Of MainWin)(Sub(f) f.CancelKey.PerformClick()))
+
+        RunMain()
+
+        Assert.Equal("AK/SK/$(title)", shownKeys)
+        Assert.Null(Registry.GetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "CardFormat", Nothing))
+        Assert.Equal(pstrDefCardFormat, pstrCardFormat)
+    End Sub
+
+    <Fact>
+    Public Sub Search_MovesTheKeywordToTheFrontOfTheHistoryAndKeepsTheZeroPriceOption()
+        ResetSettings()
+        StoreKeys("AK", "SK")
+        Registry.SetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "SeaHist", "cat" & vbTab & "dog" & vbTab & "bird")
+        Dim offered As New List(Of String)
+        Answer(OnForm(Of MainWin)(Sub(f)
+                                      offered.AddRange(f.Keywords.Items.Cast(Of String))
+                                      f.Keywords.Text = "dog"
+                                      f.TopCategory.SelectedIndex = 1
+                                      f.PriceZeroOpt.Checked = True
+                                      f.OkKey.PerformClick()
+                                  End Sub),
+               OnForm(Of InfoWin)(Sub(f) f.CancelKey.PerformClick()))
+
+        RunMain()
+
+        Assert.Equal({"cat", "dog", "bird"}, offered)
+        Assert.True(pbolSeachFlg)
+        SetDictioary()
+        Assert.Equal({"dog", "cat", "bird"}, parrSeaHist.Take(3))
+        Assert.Null(parrSeaHist(3))
+        Assert.Equal(1, Registry.GetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "PriceZeroOpt", 0))
+    End Sub
+
+    <Fact>
+    Public Sub About_ShowsTheVersionInformationAndRefusesAWrongSerial()
+        ResetSettings()
+        StoreKeys("AK", "SK")
+        Dim texts As String = ""
+        Answer(OnForm(Of MainWin)(Sub(f) f.AboutKey.PerformClick()),
+               OnForm(Of AboutWin)(Sub(f)
+                                       texts = f.AppTitle.Text & "|" & f.AppVer.Text & "|" & f.AppCopyright.Text & "|" & f.RegValue.Text
+                                       f.OkKey.PerformClick()
+                                   End Sub),
+               OnForm(Of MainWin)(Sub(f) f.CancelKey.PerformClick()))
+
+        RunMain()
+
+        Assert.Equal("FennoMex|Version 1.00|author@mail.example" & vbNewLine & "copyright (c) 2001 - 2006 Example Co.|未登録", texts)
+        Assert.False(CheckSWPass("ABCDEFGHIJKLMNOPQRSTUVW1-15"))
+        Assert.False(pbolSwFlg)
+    End Sub
+
+    <Fact>
+    Public Sub Help_EveryControlOfBothDialogsHasItsPopupText()
+        ResetSettings()
+        StoreKeys("AK", "SK")
+        Dim missing As New List(Of String)
+        Dim collect As Action(Of Form, HelpProvider) =
+            Sub(f, hp)
+                For Each c As Control In f.Controls
+                    If TypeOf c Is TextBox Or (TypeOf c Is ComboBox And c.Name.StartsWith("Dummy") = False) Or (TypeOf c Is Button And c.Name <> "AboutKey") Then
+                        If String.IsNullOrEmpty(hp.GetHelpString(c)) Then missing.Add(f.Name & "." & c.Name)
+                    End If
+                Next
+            End Sub
+        Answer(OnForm(Of MainWin)(Sub(f)
+                                      collect(f, f.HP)
+                                      f.SetupKey.PerformClick()
+                                  End Sub),
+               OnForm(Of SetupWin)(Sub(f)
+                                       collect(f, f.HP)
+                                       f.CancelKey.PerformClick()
+                                   End Sub),
+               OnForm(Of MainWin)(Sub(f) f.CancelKey.PerformClick()))
+
+        RunMain()
+
+        Assert.Empty(missing)
+    End Sub
+
+End Class
