@@ -34,17 +34,19 @@ Module Dialogs
                    End Sub}
     End Function
 
+    Private mtmrPoll As Timer
+
     ''' <summary>
-    ''' Starts answering; call it before the code that shows the first dialog. After 30 seconds
-    ''' the newest dialog is closed, so a test that waits for a dialog that never comes fails
-    ''' instead of hanging.
+    ''' Starts answering; call it before the code that shows the first dialog. RunMain stops it.
+    ''' After 30 seconds the newest dialog is closed, so a test that waits for a dialog that never
+    ''' comes fails instead of hanging.
     ''' </summary>
     Public Sub Answer(ByVal ParamArray Steps As DialogStep())
         Dim pending As New Queue(Of DialogStep)(Steps)
         Dim lastForm As Form = Nothing
         Dim started As DateTime = DateTime.Now
-        Dim poll As New Timer With {.Interval = 50}
-        AddHandler poll.Tick,
+        mtmrPoll = New Timer With {.Interval = 50}
+        AddHandler mtmrPoll.Tick,
             Sub()
                 Dim newest As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
                 If newest Is Nothing Then Return
@@ -52,22 +54,20 @@ Module Dialogs
                     newest.Close()
                     Return
                 End If
-                If pending.Count = 0 Then
-                    poll.Stop()
-                    Return
-                End If
-                If newest Is lastForm OrElse Not pending.Peek().Matches(newest) Then Return
+                If pending.Count = 0 OrElse newest Is lastForm OrElse Not pending.Peek().Matches(newest) Then Return
                 lastForm = newest
                 ' Posted, so that a dialog the step opens does not hold up this timer.
                 Dim current As DialogStep = pending.Dequeue()
                 newest.BeginInvoke(Sub() current.Act(newest))
             End Sub
-        poll.Start()
+        mtmrPoll.Start()
     End Sub
 
     Public Sub ResetSettings()
         Registry.CurrentUser.DeleteSubKeyTree(REGKEY_BASE, False)
         pstrNowKeywords = ""
+        pstrNowMinPrice = ""
+        pstrNowMaxPrice = ""
         pintNowTopCategory = 0
         pbolNowSortMode = False
         ' A new process starts with room for every item; a finished search trims the array.
@@ -94,6 +94,7 @@ Module Dialogs
             basMainCode.Main()
         Finally
             Console.SetOut(saved)
+            If mtmrPoll IsNot Nothing Then mtmrPoll.Dispose()
             ' Disposed here: Mono fails to finalize a dialog after its drawing library has shut down.
             For Each shown As Form In {pfrmMainWin, pfrmSetupWin, pfrmInfoWin, pfrmAboutWin}
                 If shown IsNot Nothing Then shown.Dispose()

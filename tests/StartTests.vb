@@ -87,23 +87,22 @@ Public Class StartTests
     Public Sub Search_MovesTheKeywordToTheFrontOfTheHistoryAndKeepsTheZeroPriceOption()
         ResetSettings()
         StoreKeys("AK", "SK")
-        Registry.SetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "SeaHist", "cat" & vbTab & "dog" & vbTab & "bird")
+        Registry.SetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "SeaHist", "cat" & vbTab & "猫" & vbTab & "bird")
         Dim offered As New List(Of String)
         Answer(OnForm(Of MainWin)(Sub(f)
                                       offered.AddRange(f.Keywords.Items.Cast(Of String))
-                                      f.Keywords.Text = "dog"
+                                      f.Keywords.Text = "猫"
                                       f.TopCategory.SelectedIndex = 1
                                       f.PriceZeroOpt.Checked = True
                                       f.OkKey.PerformClick()
-                                  End Sub),
-               OnForm(Of InfoWin)(Sub(f) f.CancelKey.PerformClick()))
+                                  End Sub))
 
         RunMain()
 
-        Assert.Equal({"cat", "dog", "bird"}, offered)
+        Assert.Equal({"cat", "猫", "bird"}, offered)
         Assert.True(pbolSeachFlg)
         SetDictioary()
-        Assert.Equal({"dog", "cat", "bird"}, parrSeaHist.Take(3))
+        Assert.Equal({"猫", "cat", "bird"}, parrSeaHist.Take(3))
         Assert.Null(parrSeaHist(3))
         Assert.Equal(1, Registry.GetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "PriceZeroOpt", 0))
     End Sub
