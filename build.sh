@@ -8,5 +8,5 @@ if ! command -v mono >/dev/null || ! command -v xvfb-run >/dev/null || [ ! -e /u
   apt-get install -y mono-devel libmono-system-windows-forms4.0-cil libmono-system-web4.0-cil xvfb >&2
 fi
 for proj in src/FennoMex.vbproj stubs/PaapiStub/PaapiStub.vbproj tests/FennoMex.Tests.vbproj; do
-  if [ -e "$proj" ]; then dotnet build -nologo -v q "$proj" >&2; fi
+  dotnet build -nologo -v q "$proj" >&2
 done
