@@ -201,11 +201,13 @@ Module PaapiStub
     End Function
 
     ''' <summary>
-    ''' Every space-separated word must occur, ignoring case, in one of the fields.
+    ''' Terms are separated by spaces (either width) or 「,」, and every term must occur, ignoring case,
+    ''' in one of the fields; a term holding 「|」 matches when any one of its alternatives occurs.
     ''' </summary>
     Private Function Matches(ByVal Fields As IEnumerable(Of String), ByVal Words As String) As Boolean
-        Return Words.Split(New Char() {" "c, "　"c}, StringSplitOptions.RemoveEmptyEntries).All(
-            Function(w) Fields.Any(Function(f) f.IndexOf(w, StringComparison.OrdinalIgnoreCase) >= 0))
+        Return Words.Split(New Char() {" "c, "　"c, ","c}, StringSplitOptions.RemoveEmptyEntries).All(
+            Function(w) w.Split(New Char() {"|"c}, StringSplitOptions.RemoveEmptyEntries).Any(
+                Function(alt) Fields.Any(Function(f) f.IndexOf(alt, StringComparison.OrdinalIgnoreCase) >= 0)))
     End Function
 
     ''' <summary>
