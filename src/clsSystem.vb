@@ -85,11 +85,14 @@ Public Class clsSystem
     End Function
 
     ''' <summary>
-    ''' Opens FileName with the system's handler. Returns 0, or -1 when it cannot be opened.
+    ''' Opens FileName with the system's handler: the shell on Windows, xdg-open (with FileName and
+    ''' Parameters as its arguments) on Unix. Returns 0, or -1 when it cannot be opened.
     ''' </summary>
     Public Function ShellEx(ByVal FileName As String, ByVal Parameters As String, ByVal ShowMode As SHEX, ByVal Wait As Boolean, ByVal TimeOut As Integer) As Integer
+        Dim info As New ProcessStartInfo(FileName, Parameters) With {.UseShellExecute = True}
+        If Environment.OSVersion.Platform = PlatformID.Unix Then info = New ProcessStartInfo("xdg-open", Trim("""" & FileName & """ " & Parameters)) With {.UseShellExecute = False}
         Try
-            Using proc As Process = Process.Start(New ProcessStartInfo(FileName, Parameters) With {.UseShellExecute = True})
+            Using proc As Process = Process.Start(info)
                 If Wait And proc IsNot Nothing Then
                     If TimeOut > 0 Then proc.WaitForExit(TimeOut) Else proc.WaitForExit()
                 End If

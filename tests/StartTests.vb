@@ -108,20 +108,43 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub About_ShowsTheVersionInformationAndRefusesAWrongSerial()
+    Public Sub About_ShowsTheVersionInformationOpensTheLinksAndRefusesAWrongSerial()
         ResetSettings()
         StoreKeys("AK", "SK")
+        ' A recording xdg-open, first on PATH, appends its arguments to a file.
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "fennomex-xdg-open")
+        Dim record As String = IO.Path.Combine(folder, "opened.txt")
+        IO.Directory.CreateDirectory(folder)
+        IO.File.Delete(record)
+        IO.File.WriteAllText(IO.Path.Combine(folder, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$*"" >> '" & record & "'" & vbLf)
+        Process.Start("chmod", "+x " & IO.Path.Combine(folder, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", folder & IO.Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+        Dim click As Action(Of LinkLabel) = Sub(link) GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
         Dim texts As String = ""
+        Dim links As String = ""
+        Dim backToSearch As Boolean = False
         Answer(OnForm(Of MainWin)(Sub(f) f.AboutKey.PerformClick()),
                OnForm(Of AboutWin)(Sub(f)
                                        texts = f.AppTitle.Text & "|" & f.AppVer.Text & "|" & f.AppCopyright.Text & "|" & f.RegValue.Text
-                                       f.OkKey.PerformClick()
+                                       links = f.SupportFormKey.Text & vbLf & f.SupportSiteKey.Text & vbLf
+                                       click(f.SupportFormKey)
                                    End Sub),
-               OnForm(Of MainWin)(Sub(f) f.CancelKey.PerformClick()))
+               OnForm(Of MainWin)(Sub(f) f.AboutKey.PerformClick()),
+               OnForm(Of AboutWin)(Sub(f) click(f.SupportSiteKey)),
+               OnForm(Of MainWin)(Sub(f)
+                                      backToSearch = True
+                                      f.CancelKey.PerformClick()
+                                  End Sub))
 
         RunMain()
 
         Assert.Equal("FennoMex|Version 1.00|author@mail.example" & vbNewLine & "copyright (c) 2001 - 2006 Example Co.|未登録", texts)
+        Assert.True(backToSearch)
+        For waited As Integer = 1 To 100
+            If IO.File.Exists(record) AndAlso IO.File.ReadAllText(record) = links Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Assert.Equal(links, IO.File.ReadAllText(record))
         Assert.False(CheckSWPass("ABCDEFGHIJKLMNOPQRSTUVW1-15"))
         Assert.False(pbolSwFlg)
     End Sub
