@@ -150,7 +150,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub Help_EveryControlOfBothDialogsHasItsPopupText()
+    Public Sub Help_EveryControlOfBothDialogsHasItsPopupTextAndTheHelpFileIsBesideTheExe()
         ResetSettings()
         StoreKeys("AK", "SK")
         Dim missing As New List(Of String)
@@ -175,6 +175,7 @@ Public Class StartTests
         RunMain()
 
         Assert.Empty(missing)
+        Assert.True(IO.File.Exists(pstrHelpPath), pstrHelpPath)
     End Sub
 
 End Class
