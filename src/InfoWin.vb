@@ -135,9 +135,9 @@ Public Class InfoWin
                     'XMLをパースする
                     Call GetItem(strReturnData)
 
-                    ' Err1 only closes the form, so on this path pintHitCount, the trim and the
-                    ' sort at Err0 are not done.
-                    If mintNowItemIndex >= 50000 Then GoTo Err1
+                    ' At the item limit the search ends through Err0, so the items are counted,
+                    ' trimmed and sorted.
+                    If mintNowItemIndex >= 50000 Then GoTo Err0
 
                     If pbolCancelFlg = True Then GoTo Err0
 
@@ -248,10 +248,10 @@ Err0:
             Label2.Text = "カテゴリ ≪ " & strCategoryName & " ≫ を検索中..."
             intCNT = 1
             mintNowItemIndex = 0
-            ' The arrays are cleared in place; unlike the all-category path, they are not resized
-            ' here.
-            Array.Clear(parrItem, 0, parrItem.Length)
-            Array.Clear(parrASIN, 0, parrASIN.Length)
+            ' As in the all-category path, the arrays get room for every item again, since an
+            ' earlier search may have trimmed parrItem.
+            ReDim parrItem(MAXITEMLENGTH)
+            ReDim parrASIN(MAXITEMLENGTH)
             Label1.Text = intCNT & " / " & "-"
             PB.Minimum = 0
             PB.Maximum = 100
@@ -851,11 +851,10 @@ Err1:
                         .IntPrice = intPrice
                         .IntUPrice = intUPrice
                         ' The new-price text is stored only when intPrice exceeds intTempPrice.
-                        ' IntNewLowPrice takes intTempPrice, not the number parsed from
-                        ' strNewLowPrice.
+                        ' IntNewLowPrice takes the number parsed from strNewLowPrice.
                         If intPrice > intTempPrice Then
                             .NewLowPrice = strNewLowPrice
-                            .IntNewLowPrice = intTempPrice
+                            .IntNewLowPrice = intLowPrice
                         Else
                             .NewLowPrice = ""
                             .IntNewLowPrice = 0

@@ -161,8 +161,8 @@ Public Class MainWin
 
         End If
 
-        ' This is reset on every search regardless of the PriceZeroOpt checkbox state.
-        pbolPriceZeroOpt = False
+        ' The search drops the items without a price when the PriceZeroOpt checkbox is checked.
+        pbolPriceZeroOpt = (PriceZeroOpt.CheckState = CheckState.Checked)
 
         strNew = Keywords.Text
         ' Moves the keyword to the front of the history. Array.IndexOf is an exact, case-sensitive

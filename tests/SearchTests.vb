@@ -133,10 +133,10 @@ Public Class SearchTests
                                      ItemXml("A3", "No price", "", ""),
                                      ItemXml("A1", "Ruby &amp; Rails", "￥ 1,980", ""))
 
-        Assert.Equal({"Ruby & Rails|￥ 1,980|￥ -----|1980|http://item/A1|http://l/A1",
-                      "Used only|￥ -----|￥ 380|380|http://item/A2|http://l/A2",
-                      "No price|￥ -----|￥ -----|0|http://item/A3|http://l/A3"},
-                     items.Select(Function(i) i.Title & "|" & i.LowPrice & "|" & i.Price & "|" & i.IntPrice & "|" & i.URL & "|" & i.ImageURL))
+        Assert.Equal({"Ruby & Rails|￥ 1,980|￥ -----|1980|￥ 1,980|1980|http://item/A1|http://l/A1",
+                      "Used only|￥ -----|￥ 380|380||0|http://item/A2|http://l/A2",
+                      "No price|￥ -----|￥ -----|0||0|http://item/A3|http://l/A3"},
+                     items.Select(Function(i) i.Title & "|" & i.LowPrice & "|" & i.Price & "|" & i.IntPrice & "|" & i.NewLowPrice & "|" & i.IntNewLowPrice & "|" & i.URL & "|" & i.ImageURL))
 
         pbolPriceZeroOpt = True
         Assert.Equal({"Ruby & Rails", "Used only"}, Parse(ItemXml("A1", "Ruby &amp; Rails", "￥ 1,980", ""),

@@ -84,27 +84,41 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub Search_MovesTheKeywordToTheFrontOfTheHistoryAndKeepsTheZeroPriceOption()
+    Public Sub Search_MovesTheKeywordToTheFrontOfTheHistoryAndAppliesAndKeepsTheZeroPriceOption()
         ResetSettings()
-        StoreKeys("AK", "SK")
-        Registry.SetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "SeaHist", "cat" & vbTab & "猫" & vbTab & "bird")
+        StoreKeys(STUB_ACCESS_KEY, STUB_SECRET_KEY)
+        Registry.SetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "SeaHist", "cat" & vbTab & "歴史|事務所" & vbTab & "bird")
         Dim offered As New List(Of String)
         Answer(OnForm(Of MainWin)(Sub(f)
                                       offered.AddRange(f.Keywords.Items.Cast(Of String))
-                                      f.Keywords.Text = "猫"
+                                      f.Keywords.Text = "歴史|事務所"
                                       f.TopCategory.SelectedIndex = 1
                                       f.PriceZeroOpt.Checked = True
                                       f.OkKey.PerformClick()
                                   End Sub))
 
-        RunMain()
+        ' 猫の歴史と文化, which has no price, is left out.
+        Assert.StartsWith("猫の事務所" & vbCrLf, RunMain())
+        Assert.Equal(0, pintHitCount)
 
-        Assert.Equal({"cat", "猫", "bird"}, offered)
-        Assert.True(pbolSeachFlg)
+        Assert.Equal({"cat", "歴史|事務所", "bird"}, offered)
         SetDictioary()
-        Assert.Equal({"猫", "cat", "bird"}, parrSeaHist.Take(3))
+        Assert.Equal({"歴史|事務所", "cat", "bird"}, parrSeaHist.Take(3))
         Assert.Null(parrSeaHist(3))
         Assert.Equal(1, Registry.GetValue("HKEY_CURRENT_USER\" & REGKEY_CONF, "PriceZeroOpt", 0))
+
+        ' The next start offers the history and the option again; its search finds more items
+        ' than the first one kept.
+        Dim restored As String = ""
+        Answer(OnForm(Of MainWin)(Sub(f)
+                                      restored = f.Keywords.Items(0) & "|" & f.PriceZeroOpt.Checked
+                                      f.Keywords.Text = "猫"
+                                      f.TopCategory.SelectedIndex = 1
+                                      f.OkKey.PerformClick()
+                                  End Sub))
+        RunMain()
+        Assert.Equal("歴史|事務所|True", restored)
+        Assert.Equal(10, parrItem.Count(Function(i) i.Title <> ""))
     End Sub
 
     <Fact>
