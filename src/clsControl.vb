@@ -139,25 +139,26 @@ Public Class clsControl
                 intWidth = (Screen.PrimaryScreen.WorkingArea.Width * 0.75)
                 intHeight = (Screen.PrimaryScreen.WorkingArea.Height * 0.75)
 
-                ' A saved value wins; the computed default is used when the value name is absent.
-                AForm.Width = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Width", intWidth)
-                AForm.Height = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Height", intHeight)
+                ' A saved value wins; the computed default is used when the value name or the key
+                ' itself is absent, for which Registry.GetValue returns Nothing.
+                AForm.Width = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Width", intWidth), intWidth)
+                AForm.Height = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Height", intHeight), intHeight)
 
                 ' Centring uses the size just applied, so these lines must follow the Width and
                 ' Height assignments; 1920-1440 halves to a Left of 240.
                 intLeft = (Screen.PrimaryScreen.WorkingArea.Width - AForm.Width) / 2
                 intTop = (Screen.PrimaryScreen.WorkingArea.Height - AForm.Height) / 2
 
-                AForm.Left = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Left", intLeft)
-                AForm.Top = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Top", intTop)
+                AForm.Left = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Left", intLeft), intLeft)
+                AForm.Top = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Top", intTop), intTop)
 
             Case SFRMODE.LTPOINT
 
                 intLeft = (Screen.PrimaryScreen.WorkingArea.Width - AForm.Width) / 2
                 intTop = (Screen.PrimaryScreen.WorkingArea.Height - AForm.Height) / 2
 
-                AForm.Left = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Left", intLeft)
-                AForm.Top = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Top", intTop)
+                AForm.Left = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Left", intLeft), intLeft)
+                AForm.Top = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & strKey, "Top", intTop), intTop)
 
         End Select
 

@@ -42,8 +42,7 @@ Partial Public Class clsHidemaru
     Private Declare Function ApiSetFocus Lib "user32" Alias "SetFocus" (ByVal HWnd As Integer) As Integer
     Private Declare Function GetWindow Lib "user32" (ByVal HWnd As Integer, ByVal wCmd As Integer) As Integer
     Private Declare Function GetClassName Lib "user32" Alias "GetClassNameA" (ByVal HWnd As Integer, ByVal lpClassName As String, ByVal nMaxCount As Integer) As Integer
-    Private Declare Function GetWindowWord Lib "user32" (ByVal hwnd As Integer, ByVal nIndex As Integer) As Short
-    Private Declare Function GetModuleFileName Lib "kernel32" Alias "GetModuleFileNameA" (ByVal hModule As Integer, ByVal lpFileName As String, ByVal nSize As Integer) As Integer
+    Private Declare Function GetWindowThreadProcessId Lib "user32" (ByVal hwnd As Integer, ByRef lpdwProcessId As Integer) As Integer
     Private Declare Function IsWindowEnabled Lib "user32" (ByVal hwnd As Integer) As Integer
     Private Declare Function GetWindowRect Lib "user32" (ByVal hwnd As Integer, ByRef lpRect As RECT) As Integer
 
@@ -240,6 +239,7 @@ Partial Public Class clsHidemaru
         Dim tmphwnd As Integer = 0
         Dim RetVal As Integer
 
+        tmpval = HidemaruHwnd
         ' The climb, the enabling and the -1 result apply only to version 8 and later in tab mode.
         ' Otherwise only the owner is set and 0 is returned.
         If Major >= 8 And GetTabMode() Then
@@ -271,7 +271,8 @@ Partial Public Class clsHidemaru
                 ' モードを元に戻す場合で秀丸が無効のときは有効にしておく。
                 If enable = 0 Then
                     EnableWindow(HidemaruHwnd, 1)
-                    SetClientFocus(HidemaruHwnd)
+                    ' The client is looked for beside the handle as it was passed, before the climb.
+                    SetClientFocus(tmpval)
                 End If
             End If
         Else
@@ -293,6 +294,9 @@ Partial Public Class clsHidemaru
         retval = 0
 
         retval = GetWindowRect(HMHandle, hmCliRect)
+        If retval = 0 Then
+            Return False
+        End If
 
         hmCliPoint.X = hmCliRect.Left
         hmCliPoint.Y = hmCliRect.Top
@@ -402,13 +406,12 @@ ErrorTrap:
         End If
 
         bufstr = Space(255)
-        Value = GetWindowWord(Hwnd, GWW_HINSTANCE)
-        ret = GetModuleFileName(Value, bufstr, Len(bufstr))
+        ' The window belongs to another process, so its executable is named from that process.
+        ret = GetWindowThreadProcessId(Hwnd, Value)
         If ret = Nothing Then
             Return False
         End If
-        ' GetModuleFileName leaves the rest of the space-filled buffer after the terminating null,
-        ' so the name is cut there.
+        bufstr = Process.GetProcessById(Value).ProcessName & ".exe" & vbNullChar
         ret = InStr(1, bufstr, vbNullChar)
         MoudleName = LCase(Mid(bufstr, 1, ret - 1))
         If MoudleName = "" Then
@@ -509,7 +512,7 @@ ErrorTrap:
         Dim Series As Integer = 0
         Dim DateTime As Integer = 0
 
-        BackupEnvRegValue = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Hidemaruo\Hidemaru\Env", "BackupEnv", &H300)
+        BackupEnvRegValue = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Hidemaruo\Hidemaru\Env", "BackupEnv", &H300), &H300)
 
         Select Case Mode
             Case HM_BACKUPENV.Series
