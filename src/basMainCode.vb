@@ -1733,8 +1733,8 @@ Module basMainCode
                     parrSort(intN, 2, 1) = "reviewrank"
                     parrSort(intN, 3, 0) = "売れている順番"
                     parrSort(intN, 3, 1) = "salesrank"
-                    parrSort(intN, 3, 0) = "関連性の高い順"
-                    parrSort(intN, 3, 1) = "relevancerank"
+                    parrSort(intN, 4, 0) = "関連性の高い順"
+                    parrSort(intN, 4, 1) = "relevancerank"
 
                 Case "Automotive"
                     parrSort(intN, 0, 0) = "価格の安い順番"
@@ -1745,8 +1745,8 @@ Module basMainCode
                     parrSort(intN, 2, 1) = "reviewrank"
                     parrSort(intN, 3, 0) = "売れている順番"
                     parrSort(intN, 3, 1) = "salesrank"
-                    parrSort(intN, 3, 0) = "関連性の高い順"
-                    parrSort(intN, 3, 1) = "relevancerank"
+                    parrSort(intN, 4, 0) = "関連性の高い順"
+                    parrSort(intN, 4, 1) = "relevancerank"
 
                 Case "OfficeProducts"
                     parrSort(intN, 0, 0) = "価格の安い順番"
@@ -1757,8 +1757,8 @@ Module basMainCode
                     parrSort(intN, 2, 1) = "reviewrank"
                     parrSort(intN, 3, 0) = "売れている順番"
                     parrSort(intN, 3, 1) = "salesrank"
-                    parrSort(intN, 3, 0) = "関連性の高い順"
-                    parrSort(intN, 3, 1) = "relevancerank"
+                    parrSort(intN, 4, 0) = "関連性の高い順"
+                    parrSort(intN, 4, 1) = "relevancerank"
 
                 Case "Beauty"
                     parrSort(intN, 0, 0) = "価格の安い順番"
@@ -1779,8 +1779,8 @@ Module basMainCode
                     parrSort(intN, 2, 1) = "reviewrank"
                     parrSort(intN, 3, 0) = "売れている順番"
                     parrSort(intN, 3, 1) = "salesrank"
-                    parrSort(intN, 3, 0) = "関連性の高い順"
-                    parrSort(intN, 3, 1) = "relevancerank"
+                    parrSort(intN, 4, 0) = "関連性の高い順"
+                    parrSort(intN, 4, 1) = "relevancerank"
 
                 Case "Shoes"
                     parrSort(intN, 0, 0) = "価格の安い順番"
@@ -1791,8 +1791,8 @@ Module basMainCode
                     parrSort(intN, 2, 1) = "reviewrank"
                     parrSort(intN, 3, 0) = "売れている順番"
                     parrSort(intN, 3, 1) = "salesrank"
-                    parrSort(intN, 3, 0) = "関連性の高い順"
-                    parrSort(intN, 3, 1) = "relevancerank"
+                    parrSort(intN, 4, 0) = "関連性の高い順"
+                    parrSort(intN, 4, 1) = "relevancerank"
 
                 Case "MP3Downloads"
                     parrSort(intN, 0, 0) = "価格の安い順番"
@@ -1817,8 +1817,8 @@ Module basMainCode
                     parrSort(intN, 2, 1) = "reviewrank"
                     parrSort(intN, 3, 0) = "売れている順番"
                     parrSort(intN, 3, 1) = "salesrank"
-                    parrSort(intN, 3, 0) = "関連性の高い順"
-                    parrSort(intN, 3, 1) = "relevancerank"
+                    parrSort(intN, 4, 0) = "関連性の高い順"
+                    parrSort(intN, 4, 1) = "relevancerank"
 
                 Case "PetSupplies"
                     parrSort(intN, 0, 0) = "価格の安い順番"
@@ -1829,8 +1829,8 @@ Module basMainCode
                     parrSort(intN, 2, 1) = "reviewrank"
                     parrSort(intN, 3, 0) = "売れている順番"
                     parrSort(intN, 3, 1) = "salesrank"
-                    parrSort(intN, 3, 0) = "関連性の高い順"
-                    parrSort(intN, 3, 1) = "relevancerank"
+                    parrSort(intN, 4, 0) = "関連性の高い順"
+                    parrSort(intN, 4, 1) = "relevancerank"
 
             End Select
         Next
@@ -2536,10 +2536,7 @@ Module basMainCode
                         data.Add(New PairOfPraAndValue("BrowseNode", SubCategory))
                     End If
                     '検索の金額Max
-                    If MaxPrice <> "" Then
-                        ' Unlike the other departments, Toys sends MaximumPrice whenever the text
-                        ' is non-empty, without the Val test, so "0" or non-numeric text is sent
-                        ' as it stands. MinimumPrice below still uses the Val test.
+                    If Val(MaxPrice) > 0 Then
                         data.Add(New PairOfPraAndValue("MaximumPrice", MaxPrice))
                     End If
                     '検索の評価の順番
