@@ -14,7 +14,6 @@ Public Class clsHidemaru
     ''' dialog then stays above the editor.
     ''' </summary>
     Private Const GWL_HWNDPARENT As Short = -8
-    Private Const GWW_HINSTANCE As Short = -6
     Private Const GW_HWNDNEXT As Short = 2
     Private Const GW_CHILD As Short = 5
 
@@ -396,7 +395,6 @@ ErrorTrap:
         Dim Value As Integer
         Dim ret As Integer
         Dim FullPath As String
-        Dim bufstr As String
         Dim MoudleName As String
 
         FullPath = ""
@@ -405,15 +403,12 @@ ErrorTrap:
             Return False
         End If
 
-        bufstr = Space(255)
         ' The window belongs to another process, so its executable is named from that process.
         ret = GetWindowThreadProcessId(Hwnd, Value)
         If ret = Nothing Then
             Return False
         End If
-        bufstr = Process.GetProcessById(Value).ProcessName & ".exe" & vbNullChar
-        ret = InStr(1, bufstr, vbNullChar)
-        MoudleName = LCase(Mid(bufstr, 1, ret - 1))
+        MoudleName = LCase(Process.GetProcessById(Value).ProcessName & ".exe")
         If MoudleName = "" Then
             Return False
         End If
