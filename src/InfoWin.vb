@@ -66,8 +66,8 @@ Public Class InfoWin
 
             mintNowItemIndex = 0
             ' Capacity is 50001 slots, indices 0 to 50000. GetItem stops at 50000 items.
-            ReDim parrItem(50000)
-            ReDim parrASIN(50000)
+            ReDim parrItem(MAXITEMLENGTH)
+            ReDim parrASIN(MAXITEMLENGTH)
             PB2.Minimum = 0
             PB2.Maximum = parrTopKey.Length
             ' Index 0 of parrTopKey is not searched. PB2.Maximum is the full length, so it is set
@@ -91,7 +91,7 @@ Public Class InfoWin
                 PB.Value = 0
 
                 Do
-                    strAccessURL = MakeRequestURL(pstrAccessKey, pstrSecretKey, "YOUR_ASSOCIATE_TAG", strNow, strNowCategory, strNowSort, strNowTarget, pstrNowKeywords, pstrNowMinPrice, pstrNowMaxPrice, intCNT)
+                    strAccessURL = MakeRequestURL(pstrAccessKey, pstrSecretKey, ASSOCIATETAG, strNow, strNowCategory, strNowSort, strNowTarget, pstrNowKeywords, pstrNowMinPrice, pstrNowMaxPrice, intCNT)
 
                     CheckURL = New Uri(strAccessURL)
                     ' The flag is cleared before the request so that the wait below ends only when
@@ -99,7 +99,7 @@ Public Class InfoWin
                     mbolDLFlg = False
                     mstrResultBuffer = ""
 
-                    pclsHTTP.GetFile(CheckURL, pstrTempPath & "\hmas.tmp")
+                    pclsHTTP.GetFile(CheckURL, strTempFile)
 
                     ' This waits for GetFileCompleted while keeping the dialog responsive. Cancel
                     ' jumps to Err0, so the items gathered so far are still trimmed and sorted.
@@ -137,7 +137,7 @@ Public Class InfoWin
 
                     ' At the item limit the search ends through Err0, so the items are counted,
                     ' trimmed and sorted.
-                    If mintNowItemIndex >= 50000 Then GoTo Err0
+                    If mintNowItemIndex >= MAXITEMLENGTH Then GoTo Err0
 
                     If pbolCancelFlg = True Then GoTo Err0
 
@@ -256,11 +256,11 @@ Err0:
             PB.Minimum = 0
             PB.Maximum = 100
             Do
-                strAccessURL = MakeRequestURL(pstrAccessKey, pstrSecretKey, "YOUR_ASSOCIATE_TAG", strNow, strNowCategory, strNowSort, strNowTarget, pstrNowKeywords, pstrNowMinPrice, pstrNowMaxPrice, intCNT)
+                strAccessURL = MakeRequestURL(pstrAccessKey, pstrSecretKey, ASSOCIATETAG, strNow, strNowCategory, strNowSort, strNowTarget, pstrNowKeywords, pstrNowMinPrice, pstrNowMaxPrice, intCNT)
 
                 CheckURL = New Uri(strAccessURL)
                 mbolDLFlg = False
-                pclsHTTP.GetFile(CheckURL, pstrTempPath & "\hmas.tmp")
+                pclsHTTP.GetFile(CheckURL, strTempFile)
                 ' Cancel leaves only this wait. The file is still read, and the cancel test below
                 ' ends paging.
                 Do
@@ -868,7 +868,7 @@ Err1:
             End If
             ' GetItem returns once the 50000th item is stored and leaves the rest of the page
             ' unread.
-            If mintNowItemIndex = 50000 Then Exit Sub
+            If mintNowItemIndex = MAXITEMLENGTH Then Exit Sub
         Loop
 
     End Sub
