@@ -42,7 +42,7 @@ Public Class MainWin
 
 
     ''' <summary>
-    ''' Warns before an all-categories search. Only ButtonResult 6 returns True, and every other
+    ''' Warns before an all-categories search. Only Yes returns True, and every other
     ''' result cancels the search.
     ''' </summary>
     Private Function CheckAlert() As Boolean
@@ -63,23 +63,23 @@ Public Class MainWin
             .Message = strMsg
             .ShowCheckBox = True
             .CheckBoxTitle = "今後このメッセージを表示しない(&M)"
-            .ShowMode = 4
+            .ShowMode = MsgBoxStyle.YesNo
             .ShowDialog()
 
-            If .ButtonResult = 6 Then
+            If .ButtonResult = MsgBoxResult.Yes Then
                 bolResult = True
                 ' A ticked checkbox stores "Alert" so the warning is not shown again. Otherwise
                 ' the value is removed and the warning returns next time.
                 If .CheckBoxResult Then
                     With pclsRegistory
                         .HKEY = clsRegistory.REGTOPKEY.HKEY_CURRENT_USER
-                        .SubKey = "Software\Evdeza\FennoMex\Conf"
+                        .SubKey = REGKEY_CONF
                         .SetValue("Alert", True)
                     End With
                 Else
                     With pclsRegistory
                         .HKEY = clsRegistory.REGTOPKEY.HKEY_CURRENT_USER
-                        .SubKey = "Software\Evdeza\FennoMex\Conf"
+                        .SubKey = REGKEY_CONF
                         .DeleteKey("Alert")
                     End With
                 End If
@@ -149,7 +149,7 @@ Public Class MainWin
 
             With pclsRegistory
                 .HKEY = clsRegistory.REGTOPKEY.HKEY_CURRENT_USER
-                .SubKey = "Software\Evdeza\FennoMex\Conf"
+                .SubKey = REGKEY_CONF
                 .GetValue("Alert", False, bolAlert)
             End With
 
@@ -219,7 +219,7 @@ Public Class MainWin
         strSaveMac = Join(parrSeaHist, vbTab)
         With pclsRegistory
             .HKEY = clsRegistory.REGTOPKEY.HKEY_CURRENT_USER
-            .SubKey = "Software\Evdeza\FennoMex\Conf"
+            .SubKey = REGKEY_CONF
             .SetValue("SeaHist", strSaveMac)
         End With
 
@@ -228,7 +228,7 @@ Public Class MainWin
         i = 0
 
         pclsRegistory.HKEY = clsRegistory.REGTOPKEY.HKEY_CURRENT_USER
-        pclsRegistory.SubKey = "Software\Evdeza\FennoMex\Conf"
+        pclsRegistory.SubKey = REGKEY_CONF
         ' Saved as 1 or 0. InitControlValue treats any non-zero value as checked.
         If PriceZeroOpt.CheckState = CheckState.Checked Then
             pclsRegistory.SetValue("PriceZeroOpt", 1)
@@ -461,7 +461,7 @@ Public Class MainWin
         End If
 
         pclsRegistory.HKEY = clsRegistory.REGTOPKEY.HKEY_CURRENT_USER
-        pclsRegistory.SubKey = "Software\Evdeza\FennoMex\Conf"
+        pclsRegistory.SubKey = REGKEY_CONF
         ' The loop variable i is reused to receive the stored value, which defaults to 0.
         pclsRegistory.GetValue("PriceZeroOpt", 0, i)
         If i = 0 Then

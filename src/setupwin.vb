@@ -97,7 +97,7 @@ Public Class SetupWin
         '//レジストリに書き込み
         With pclsRegistory
             .HKEY = clsRegistory.REGTOPKEY.HKEY_CURRENT_USER
-            .SubKey = "Software\Evdeza\FennoMex\Conf"
+            .SubKey = REGKEY_CONF
 
             ' Both keys are stored only in encoded form. Reading them back needs the matching
             ' decode mode of ConvPassword2.
