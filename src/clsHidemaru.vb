@@ -51,10 +51,7 @@ End Class
 
 #Region " 定数定義"
 Partial Public Class clsHidemaru
-    ''' <summary>
-    ''' &amp;H4D7 is WM_USER + &amp;HD7.
-    ''' </summary>
-    Private Const WM_REARRANGE_WINDOW As Decimal = &H4D7
+    Private Const WM_REARRANGE_WINDOW = WM_USER + &HD7
 End Class
 #End Region
 
@@ -155,11 +152,9 @@ Partial Public Class clsHidemaru
 
         Dim fullpath As String
         Dim subKey As String
-        Dim key As String
 
         fullpath = ""
         subKey = ""
-        key = ""
 
         subKey = "Software\Microsoft\Windows\CurrentVersion\Uninstall\Hidemaru"
 
@@ -378,9 +373,6 @@ ErrorTrap:
 
         Dim result As Integer = 0
 
-        If CommandCode = &H1011 Then
-        End If
-
         ' Asynchronous, and lParam is always sent as 0 whatever the caller passes.
         result = PostMessage(hwnd, WM_COMMAND, CommandCode, 0)
         If result = 0 Then
@@ -394,10 +386,7 @@ ErrorTrap:
     Public Function CheckHidemaruHwnd(ByVal Hwnd As Integer, ByVal DebugMode As Boolean) As Boolean
         Dim Value As Integer
         Dim ret As Integer
-        Dim FullPath As String
-        Dim MoudleName As String
-
-        FullPath = ""
+        Dim ModuleName As String
 
         If Hwnd = Nothing Then
             Return False
@@ -408,16 +397,16 @@ ErrorTrap:
         If ret = Nothing Then
             Return False
         End If
-        MoudleName = LCase(Process.GetProcessById(Value).ProcessName & ".exe")
-        If MoudleName = "" Then
+        ModuleName = LCase(Process.GetProcessById(Value).ProcessName & ".exe")
+        If ModuleName = "" Then
             Return False
         End If
 
         ' The test is case-insensitive because the name was lowercased. turukame.exe is refused
         ' even in debug mode, and any other module is accepted only in debug mode.
-        If MoudleName.IndexOf("hidemaru.exe") <> -1 Then
+        If ModuleName.IndexOf("hidemaru.exe") <> -1 Then
             Return True
-        ElseIf MoudleName.IndexOf("turukame.exe") <> -1 Then
+        ElseIf ModuleName.IndexOf("turukame.exe") <> -1 Then
             Return False
         Else
             If DebugMode Then
@@ -505,7 +494,6 @@ ErrorTrap:
 
         Dim BackupEnvRegValue As Integer = 0 'レジストリ値
         Dim Series As Integer = 0
-        Dim DateTime As Integer = 0
 
         BackupEnvRegValue = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Hidemaruo\Hidemaru\Env", "BackupEnv", &H300), &H300)
 
@@ -513,9 +501,9 @@ ErrorTrap:
             Case HM_BACKUPENV.Series
                 ' Bits 8 to 15 as a number from 0 to 255, for example the default &H300 gives 3 -
                 ' 256 = -253, then -253 + 256 = 3.
-                DateTime = ((BackupEnvRegValue And &HFF00) / &H100) - &H100
-                If DateTime < 0 Then DateTime = DateTime + &H100
-                Return DateTime
+                Series = ((BackupEnvRegValue And &HFF00) / &H100) - &H100
+                If Series < 0 Then Series = Series + &H100
+                Return Series
             Case HM_BACKUPENV.HowTo
                 ' The flag cases return the masked bit itself, not 1, so callers must test for
                 ' nonzero.
