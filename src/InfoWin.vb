@@ -474,7 +474,6 @@ Err1:
         Dim intUPrice As Integer
         Dim strTitle As String = ""
         Dim strURL As String
-        Dim strOfferURL As String
         Dim strImageURL As String
         Dim strSImageURL As String
 
@@ -486,7 +485,6 @@ Err1:
 
         strASIN = ""
         strURL = ""
-        strOfferURL = ""
         strImageURL = ""
         strSImageURL = ""
         strTempPrice = ""
@@ -519,13 +517,11 @@ Err1:
             strTempPrice = ""
             strPrice = ""
             strLowPrice = ""
-            strLowPrice = ""
             strNewLowPrice = ""
 
 
             strASIN = ""
             strURL = ""
-            strOfferURL = ""
             strImageURL = ""
             strSImageURL = ""
 
@@ -888,23 +884,21 @@ Err1:
     End Sub
 
     Private Sub frmInfoWin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim pclsControl1 As clsControl = pclsControl
         Me.Width = 380
         ' Each control is placed relative to the one above it, so this order must be kept. The
         ' form height is then taken from the cancel button plus margins and the title bar.
-        pclsControl1.Move(Me.Label5, pclsControl1.FORMMARGIN, pclsControl1.FORMMARGIN, -1, -1)
-        pclsControl1.Move(Me.PB2, Me.Label5.Left, Me.Label5.Top + Me.Label5.Height + pclsControl1.FORMMARGIN_H, Me.ClientRectangle.Width - pclsControl1.FORMMARGIN_W, -1)
-        pclsControl1.Move(Me.Label2, Me.PB2.Left, Me.PB2.Top + Me.PB2.Height + pclsControl1.FORMMARGIN_H, -1, -1)
-        pclsControl1.Move(Me.PB, Me.Label2.Left, Me.Label2.Top + Me.Label2.Height + pclsControl1.FORMMARGIN_H, Me.ClientRectangle.Width - pclsControl1.FORMMARGIN_W, -1)
-        pclsControl1.Move(Me.Label1, Me.PB.Left, Me.PB.Top + Me.PB.Height + pclsControl1.FORMMARGIN_H, Me.PB.Width, -1)
+        pclsControl.Move(Me.Label5, pclsControl.FORMMARGIN, pclsControl.FORMMARGIN, -1, -1)
+        pclsControl.Move(Me.PB2, Me.Label5.Left, Me.Label5.Top + Me.Label5.Height + pclsControl.FORMMARGIN_H, Me.ClientRectangle.Width - pclsControl.FORMMARGIN_W, -1)
+        pclsControl.Move(Me.Label2, Me.PB2.Left, Me.PB2.Top + Me.PB2.Height + pclsControl.FORMMARGIN_H, -1, -1)
+        pclsControl.Move(Me.PB, Me.Label2.Left, Me.Label2.Top + Me.Label2.Height + pclsControl.FORMMARGIN_H, Me.ClientRectangle.Width - pclsControl.FORMMARGIN_W, -1)
+        pclsControl.Move(Me.Label1, Me.PB.Left, Me.PB.Top + Me.PB.Height + pclsControl.FORMMARGIN_H, Me.PB.Width, -1)
         Me.Label1.TextAlign = ContentAlignment.MiddleRight
-        pclsControl1.Move(Me.Label4, Me.Label1.Left, Me.Label1.Top + Me.Label1.Height + pclsControl1.FORMMARGIN_H, Me.Label1.Width, -1)
+        pclsControl.Move(Me.Label4, Me.Label1.Left, Me.Label1.Top + Me.Label1.Height + pclsControl.FORMMARGIN_H, Me.Label1.Width, -1)
         Me.Label4.TextAlign = ContentAlignment.MiddleCenter
-        pclsControl1.Move(Me.Label3, Me.Label4.Left, Me.Label4.Top + Me.Label4.Height + pclsControl1.FORMMARGIN_H, Me.Label1.Width, -1)
+        pclsControl.Move(Me.Label3, Me.Label4.Left, Me.Label4.Top + Me.Label4.Height + pclsControl.FORMMARGIN_H, Me.Label1.Width, -1)
         Me.Label3.TextAlign = ContentAlignment.MiddleCenter
-        pclsControl1.Move(CancelKey, CInt((Me.ClientRectangle.Width - Me.CancelKey.Width) / 2), Me.Label3.Top + Me.Label3.Height + pclsControl1.FORMMARGIN_H, -1, -1)
-        Me.Height = Me.CancelKey.Top + Me.CancelKey.Height + pclsControl1.FORMMARGIN + pclsControl1.FORMMARGIN_H + pclsControl1.GetFormTitleHeight()
-        pclsControl1 = Nothing
+        pclsControl.Move(CancelKey, (Me.ClientRectangle.Width - Me.CancelKey.Width) / 2, Me.Label3.Top + Me.Label3.Height + pclsControl.FORMMARGIN_H, -1, -1)
+        Me.Height = Me.CancelKey.Top + Me.CancelKey.Height + pclsControl.FORMMARGIN + pclsControl.FORMMARGIN_H + pclsControl.GetFormTitleHeight()
 
         If pbolSwFlg = True Then
             Me.Label4.Text = "このカテゴリの検索ヒット数は100件を超えています。" & vbCrLf

@@ -22,9 +22,6 @@ Public Class MainWin
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
 
-        Dim lngRet As Integer = 0
-        Dim intWork As Integer = 0
-
         On Error Resume Next
 
         If m.Msg = &H112 Then '// WM_SYSCOMMAND
@@ -222,10 +219,6 @@ Public Class MainWin
             .SubKey = REGKEY_CONF
             .SetValue("SeaHist", strSaveMac)
         End With
-
-        Dim i As Integer
-
-        i = 0
 
         pclsRegistory.HKEY = clsRegistory.REGTOPKEY.HKEY_CURRENT_USER
         pclsRegistory.SubKey = REGKEY_CONF
@@ -490,7 +483,6 @@ Public Class MainWin
         Dim strKey As String
         Dim intKey As Integer
         Dim intCnt As Integer
-        Dim intTw As Integer
 
         pintNowTopCategory = TopCategory.SelectedIndex
         pstrNowTopCategory = TopCategory.SelectedItem
@@ -712,7 +704,6 @@ Public Class MainWin
 
         intKey = -1
         intCnt = 0
-        intTw = Environment.TickCount
 
         ' The hidden DummyCombos sit on the same bounds as the real boxes. They keep showing the
         ' old selection while the real boxes are hidden, cleared and refilled.

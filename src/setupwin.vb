@@ -3,14 +3,13 @@ Public Class SetupWin
 
     Private Sub SetupWin_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strText As String
-        Dim clsS As clsControl = pclsControl
 
         '初期サイズ変更
         Width = 400
         Height = 260
         ' Layout runs after the resize because every position derives from ClientRectangle. The
         ' button row is placed before CardFormat because its height depends on OkKey.Top.
-        With clsS
+        With pclsControl
             'キー位置設定
             .Move(AccessKey, Label2.Width + .FORMMARGIN_H * 3, .FORMMARGIN, ClientRectangle.Width - (Label2.Width + .FORMMARGIN_H * 5), -1)
             .Move(Label1, .FORMMARGIN, (AccessKey.Height - Label1.Height) / 2 + AccessKey.Top, -1, -1)
