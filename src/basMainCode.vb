@@ -2908,7 +2908,7 @@ Module basMainCode
             Dim canonicalString As String = query.ToString()
             ' Only a line feed goes between the parts. Using vbCrLf or vbCr instead would change
             ' the signed bytes and therefore every signature.
-            Dim reEnd As String = Chr(10)
+            Dim reEnd As String = vbLf
             ' The string to sign is the method, host, path and sorted query, joined by a bare line
             ' feed. The host and path here must be the same as those in the URL at the end of this
             ' function; changing one without the other produces a signature the request no longer
@@ -3001,7 +3001,7 @@ Module basMainCode
             Next
 
             Dim canonicalString As String = query.ToString()
-            Dim reEnd As String = Chr(10)
+            Dim reEnd As String = vbLf
             Dim stringToSign As String = "GET" & reEnd & "ecs.amazonaws.jp" & reEnd & "/onca/xml" & reEnd & canonicalString
             Dim unsignedString As Byte() = System.Text.Encoding.UTF8.GetBytes(stringToSign)
 
