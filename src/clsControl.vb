@@ -60,9 +60,6 @@ Public Class clsControl
     Function GetMaxButtonWidth(ByVal AForm As Form, ByVal DLabel As Label) As Integer
         Dim AControl As Control = Nothing
         Dim RtnWidth As Integer = 0
-        Dim WkLabel As Label = Nothing
-
-        WkLabel = DLabel
 
         ' AutoSize lets the label's Width follow each button's text. The label is left holding the
         ' last button's text.
@@ -77,10 +74,7 @@ Public Class clsControl
                 DLabel.Text = AControl.Text
                 If RtnWidth < DLabel.Width + FORMMARGIN Then RtnWidth = DLabel.Width + FORMMARGIN
             End If
-
-            AControl = Nothing
         Next
-        DLabel = WkLabel
 
         ' -1 means no button needs more than BUTTONWIDTH (88). For example a label width of 90
         ' plus the margin of 12 returns 102.
